@@ -90,7 +90,6 @@ Partial Module Module3
         Ss = lc
 
     End Function
-    Dim pl4 As Integer
     Private Function execom9() As Integer
         Dim pr1, x As Integer
         pr1 = 0
