@@ -1,8 +1,3 @@
-Imports System.Diagnostics
-Imports System.IO
-Imports System.Text
-Imports System.Text.RegularExpressions
-
 ' Plays the real exe under Mono on a private Xvfb display, typing each InputBox answer with xdotool.
 Public Class HangmanTests
     Dim display As String
