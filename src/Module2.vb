@@ -35,6 +35,7 @@ Module Module2
     Dim mData(201) As String
 
     Sub Main()
+        Randomize()
         numData = -1
         mData(0) = "3"
         mData(1) = "8"
@@ -258,7 +259,7 @@ ZNUM:
         System.Console.WriteLine("LET'S PLAY HANGMAN.")  'PRINT "LET'S PLAY HANGMAN."
         S1490()
 
-        System.Console.WriteLine(L)
+        System.Console.WriteLine("")
 
         ' plural endings, switched to the singular when the count is 1
         Wstr7 = "IES"
@@ -334,7 +335,7 @@ ZNUM:
         For J = 1 To A
             System.Console.Write(Cstrarr(J) + " ")    'PRINT CSTR$(J)," "
         Next
-        System.Console.WriteLine(L)
+        System.Console.WriteLine("")
 11: Q = 0   'GOTO310IFQ=1
 310:
         System.Console.WriteLine("GUESS")    'PRINT "GUESS"
@@ -406,7 +407,7 @@ ZNUM:
         If Tstr = "YES" Then
             GoTo 200
         End If
-        System.Console.WriteLine(L)   'PRINT L
+        System.Console.WriteLine("")  'PRINT ""
         ' The plural endings are switched to the singular only for a count of exactly one.
         If W8 = 1 Then Wstr7 = "Y"
         If L8 = 1 Then Lstr7 = "."
@@ -432,7 +433,7 @@ ZNUM:
                 System.Console.Write(Qstrarr(5 * (I - 1) + J)) 'PRINT QSTR$(5*(K1-1)+K2)," "
             Next J
 
-            System.Console.WriteLine(L)   'PRINT L
+            System.Console.WriteLine("")  'PRINT ""
         Next I
         System.Console.WriteLine("I")
         System.Console.WriteLine("--------")

@@ -115,7 +115,7 @@ Partial Module Module3
     End Sub
 
     Private Sub changeo()
-        Dim q1, q2 As Integer
+        Dim q2 As Integer
 
         f3a = f2
         i6 = 0  'Count number of "and" or "or" (bwb)
@@ -141,8 +141,8 @@ Partial Module Module3
         i5 = 0
         i6 = 0
         i7 = 0
-        q1 = Len(f2)
-        For i4 = 1 To q1
+        i4 = 1
+        Do While i4 <= Len(f2)
             If Microsoft.VisualBasic.Mid(f2, i4, 1) = "(" Then i5 = i5 + 1      'Count parenthesis
             If Microsoft.VisualBasic.Mid(f2, i4, 1) = ")" Then i5 = i5 - 1
             ' Two-character operators are tested before the single "<", ">" and "=", so "<>"
@@ -241,7 +241,8 @@ Partial Module Module3
                 If i5 > 0 Then fo1 = 1
             End If
 qw:
-        Next i4
+            i4 = i4 + 1
+        Loop
         'Set flag to put parentheses around "if..then" statements.
         If (i6 = 1 And Not i7 = 2) Or i6 > 1 Then fo1 = 1
     End Sub
@@ -416,7 +417,7 @@ q5:
                         temp = "'" & l1a
                     ElseIf l24 = 1 Then
                         For j3 = l23 To 1 Step -1
-                            If Microsoft.VisualBasic.Mid(LCase(newf1), j3, 3) = "if " Then
+                            If LCase(Microsoft.VisualBasic.Mid(" " & newf1, j3, 4)) Like "[ :]if " Then
                                 newf1 = Microsoft.VisualBasic.Left(newf1, j3 - 1) & "'" & Microsoft.VisualBasic.Right(newf1, Len(newf1) - j3 + 1)
                                 Exit For
                             End If

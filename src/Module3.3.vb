@@ -135,7 +135,7 @@ L6:
         If LCase(Right(newf1, 4)) = "then" Then
             For k As Integer = Len(newf1) To 1 Step -1
                 ' Search backwards so only the last IF on the line is commented out.
-                If LCase(Mid(newf1, k, 2)) = "if" Then
+                If LCase(Mid(" " & newf1 & " ", k, 4)) Like "[ :]if[ (]" Then
                     newf1 = Left(newf1, k - 1) & "' " & Right(newf1, Len(newf1) - k + 1)
                     temp = l1a
                     l41 = " "

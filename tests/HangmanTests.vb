@@ -2,6 +2,8 @@
 Public Class HangmanTests
     Dim display As String
     Dim lastWindow As String = ""
+    Dim output As New Text.StringBuilder
+    Dim seen As Integer
 
     Function Run(file As String, args As String) As Process
         Dim info As New ProcessStartInfo(file, args) With {.UseShellExecute = False, .RedirectStandardOutput = True}
@@ -9,12 +11,12 @@ Public Class HangmanTests
         Return Process.Start(info)
     End Function
 
-    ' Waits for a new InputBox, then types the answer into it.
-    Sub Answer(text As String)
+    ' Waits for a new InputBox and returns what the game printed since the last one.
+    Function NextBox() As String
         Dim timer = Stopwatch.StartNew()
         Dim window As String = Nothing
         Do While window Is Nothing
-            Assert.True(timer.Elapsed.TotalSeconds < 60, "no InputBox for " & text)
+            Assert.True(timer.Elapsed.TotalSeconds < 60, "no InputBox")
             Dim search = Run("xdotool", "search --onlyvisible --name ^MBasic2VB$")
             window = search.StandardOutput.ReadToEnd().Split(vbLf).FirstOrDefault(Function(w) w <> "" And w <> lastWindow)
             search.WaitForExit()
@@ -22,46 +24,65 @@ Public Class HangmanTests
         Loop
         lastWindow = window
         Run("xdotool", "windowfocus --sync " & window).WaitForExit()
+        SyncLock output
+            NextBox = output.ToString(seen, output.Length - seen)
+            seen = output.Length
+        End SyncLock
+    End Function
+
+    Sub Type(text As String)
         If text <> "" Then Run("xdotool", "type --delay 20 " & text).WaitForExit()
         Run("xdotool", "key Return").WaitForExit()
     End Sub
-
-    Function Play(ParamArray answers As String()) As String
-        Dim exe = Path.Combine(AppContext.BaseDirectory, "..", "..", "..", "..", "src", "bin",
-                               New DirectoryInfo(AppContext.BaseDirectory).Parent.Name, "net48", "MBasic2VB.exe")
-        Dim game = Run("mono", exe)
-        Dim output = game.StandardOutput.ReadToEndAsync()
-        For Each a In answers
-            Answer(a)
-        Next
-        Assert.True(game.WaitForExit(60000), "the game did not end")
-        Return output.Result
-    End Function
 
     <Fact>
     Public Sub PlaysWinLossRepeatAndGiveUp()
         Dim xvfb = Run("Xvfb", "-displayfd 1 -nolisten tcp -screen 0 1024x768x24")
         Try
             display = ":" & xvfb.StandardOutput.ReadLine()
-            ' Rnd is never seeded, so both runs get the same first word: learn it by giving up.
-            Dim first = Play("BOB", "YES", "*", "NO", "")
-            Assert.Contains("THE WORD WAS", first)
-            Dim shown = first.Substring(first.IndexOf("THE WORD WAS")).Split(vbLf).Skip(1).TakeWhile(Function(s) s <> "")
-            Dim letters = shown.Distinct().ToList()
+            Dim exe = Path.Combine(AppContext.BaseDirectory, "..", "..", "..", "..", "src", "bin",
+                                   New DirectoryInfo(AppContext.BaseDirectory).Parent.Name, "net48", "MBasic2VB.exe")
+            Dim game = Run("mono", exe)
+            Dim reader As New Threading.Thread(Sub()
+                                                   Dim c = game.StandardOutput.Read()
+                                                   Do While c >= 0
+                                                       SyncLock output
+                                                           output.Append(ChrW(c))
+                                                       End SyncLock
+                                                       c = game.StandardOutput.Read()
+                                                   Loop
+                                               End Sub)
+            reader.Start()
+            NextBox() : Type("BOB") : NextBox() : Type("YES")
 
-            Dim guesses As New List(Of String) From {"BOB", "YES", letters(0)}
-            guesses.AddRange(letters)
-            guesses.Add("YES")
-            guesses.AddRange("0123456789".Select(Function(c) c.ToString()))
-            guesses.AddRange({"NO", ""})
-            Dim second = Play(guesses.ToArray())
+            ' The words are random: guess common letters, and give up a word with "*" before its
+            ' last miss, until a word is won.
+            Dim said = NextBox()
+            For round = 1 To 100
+                For Each c In "ETAOINSRHLDCUMFPGWYBVKXJQZ"
+                    Type(If(said.Contains("YOU HAVE 1 MORE"), "*", c.ToString()))
+                    said = NextBox()
+                    If said.Contains("THE WORD WAS") Then Exit For
+                Next
+                If said.Contains("YOU WIN") Then Exit For
+                Type("YES") : said = NextBox()
+            Next
+            Type("YES") : NextBox()
+            ' Ten misses, one of them a repeat, lose the next word.
+            For Each d In "0012345678"
+                Type(d) : NextBox()
+            Next
+            Type("NO") : NextBox() : Type("")
+            Assert.True(game.WaitForExit(60000), "the game did not end")
+            reader.Join()
 
-            Dim afterRepeat = second.Substring(second.IndexOf("NO...YOU TRIED THIS BEFORE."))
-            Assert.Matches(New Regex("^I (?! {5}).{5}\d+$", RegexOptions.Multiline), afterRepeat)
-            Assert.Contains("YOU WIN", second)
-            Assert.Contains("YOU HAVE BEEN HUNG!", second)
-            Assert.Contains("1VICTORY", second)
-            Assert.Contains("1DEFEAT.", second)
+            Dim played = output.ToString()
+            Dim afterRepeat = played.Substring(played.IndexOf("NO...YOU TRIED THIS BEFORE."))
+            Assert.Matches(New Regex("^I (?! {5}).{5}$", RegexOptions.Multiline), afterRepeat)
+            Assert.Contains("YOU WIN", played)
+            Assert.Contains("YOU HAVE BEEN HUNG!", played)
+            Assert.Contains("1VICTORY", played)
+            Assert.Contains("1DEFEAT.", played)
         Finally
             xvfb.Kill()
         End Try
