@@ -397,7 +397,7 @@ ZNUM:
 6:
         System.Console.WriteLine("THE WORD WAS ")    'PRINT "THE WORD WAS "
         For J = 1 To A
-            System.Console.WriteLine(Wstrarr(J).ToString())  'PRINT WSTR$(J)
+            System.Console.WriteLine(Wstrarr(J))  'PRINT WSTR$(J)
         Next
 
         System.Console.WriteLine("")  'PRINT ""
@@ -412,15 +412,11 @@ ZNUM:
         If W8 = 1 Then Wstr7 = "Y"
         If L8 = 1 Then Lstr7 = "."
         System.Console.WriteLine("WELL " + Nstr + " YOU RETIRE WITH A RECORD OF" + W8.ToString() + "VICTOR" + Wstr7 + " AND")
-        System.Console.WriteLine(L8.ToString() + "DEFEAT" + Lstr7.ToString())
+        System.Console.WriteLine(L8.ToString() + "DEFEAT" + Lstr7)
 
-        If W8 <= 0 Then
-
-        End If
         System.Console.WriteLine("THANKS FOR PLAYING THE ADVANCED LEVEL OF HANGMAN.")    'PRINT "THANKS FOR PLAYING THE ADVANCED LEVEL OF HANGMAN."
-        Dim endapp As String
         ' The input box holds the console open until dismissed, and End then stops the program.
-        endapp = InputBox("")
+        InputBox("")
         End
     End Sub
 
@@ -440,9 +436,6 @@ ZNUM:
     End Sub
 
     Private Sub S1480()
-        If X > 0 Then   'IF X>0 THEN1310
-        Else
-        End If
         S1490()
         System.Console.WriteLine("YOU HAVE " + X.ToString() + " MORE GUESSES.")
     End Sub
@@ -464,10 +457,10 @@ ZNUM:
                     ' Gstr1 and A5 serve as swap space here, so after this call Gstr1 no longer
                     ' holds the guess.
                     Gstr1 = Bstrarr(N - I)
-                    Bstrarr(N - I) = Bstrarr(((N - I) + 1))
-                    Bstrarr(((N - I) + 1)) = Gstr1
+                    Bstrarr(N - I) = Bstrarr((N - I) + 1)
+                    Bstrarr((N - I) + 1) = Gstr1
                     A5 = Barr(N - I)
-                    Barr(N - I) = Barr(((N - I) + 1))
+                    Barr(N - I) = Barr((N - I) + 1)
                     Barr((N - I) + 1) = A5
                 End If
             Next
