@@ -5,15 +5,12 @@ Partial Module Module3
     ''' </summary>
     Public Function Gs(ByVal t11 As String, ByVal t1 As Integer) As String
         Dim i1 As Integer
-        Dim t As String
         i1 = InStr(1, t11, ",")
-        t = ""
         If i1 > 0 Then
-            t = Microsoft.VisualBasic.Left(t11, i1 - 1)
+            Gs = Microsoft.VisualBasic.Left(t11, i1 - 1)
         Else
-            t = t11
+            Gs = t11
         End If
-        Gs = t
     End Function
     Public Function Ss(ByVal s1 As Integer, ByVal s11 As String, ByVal s2 As String) As Integer
         Dim aa As Integer, ab As String, lcnc As Integer, lc As Integer
@@ -115,8 +112,6 @@ Partial Module Module3
     End Sub
 
     Private Sub changeo()
-        Dim q2 As Integer
-
         f3a = f2
         i6 = 0  'Count number of "and" or "or" (bwb)
         Do
@@ -125,8 +120,7 @@ Partial Module Module3
             i6 = InStr(1, f2, "  ")       'Is text stored in if statement with more than
             If i6 > 0 Then              'one space between items?
                 i6a = 0
-                q2 = i6
-                For i5 = 1 To q2
+                For i5 = 1 To i6
                     If Microsoft.VisualBasic.Mid(f2, i5, 1) = Chr(34) Then i6a = i6a + 1
                 Next
                 If i6a / 2 = Int(i6a / 2) Then
@@ -311,15 +305,12 @@ q18:
     End Sub
 
     Private Sub norem()
-        Dim q1 As Integer
-
         ' Joins the line holding r onto the one before it. If r is absent or no CRLF precedes it,
         ' newf1 is unchanged.
         i3 = InStr(1, newf1, r)
         i4 = 0
-        q1 = i3
-        For i2 = q1 To 1 Step -1
-            If Microsoft.VisualBasic.Mid(newf1, i2, 1) = Chr(13) And Microsoft.VisualBasic.Mid(newf1, i2 + 1, 1) = Chr(10) Then
+        For i2 = i3 To 1 Step -1
+            If Microsoft.VisualBasic.Mid(newf1, i2, 1) = vbCr And Microsoft.VisualBasic.Mid(newf1, i2 + 1, 1) = vbLf Then
                 i4 = i2
                 Exit For
             End If
@@ -335,7 +326,7 @@ q18:
     End Sub
     Private Sub qbgoto()
         Dim pr1 As Integer
-        Dim q1, q2 As Integer
+        Dim q2 As Integer
         Dim j1, j2, j3 As Integer
 
         If isQBG = 1 Then GoTo q5
@@ -343,8 +334,7 @@ q18:
         If LCase(Microsoft.VisualBasic.Left(l11, 3)) <> "run" And LCase(Microsoft.VisualBasic.Left(l11, 6)) <> "resume" And LCase(Microsoft.VisualBasic.Left(l11, 7)) <> "restore" And LCase(Microsoft.VisualBasic.Left(l11, 6)) <> "return" Then
             i11 = LTrim(RTrim(Microsoft.VisualBasic.Right(l1a, Len(l1a) - pl4)))
             pr1 = Len(i11) + 1
-            q1 = Len(i11)
-            For q2 = 1 To q1
+            For q2 = 1 To Len(i11)
                 ' pr1 marks the first non-digit and stays Len+1 when the target is all digits, so
                 ' nothing trails it.
                 If Microsoft.VisualBasic.Mid(i11, q2, 1) < "0" Or Microsoft.VisualBasic.Mid(i11, q2, 1) > "9" Then pr1 = q2 : Exit For
@@ -382,7 +372,7 @@ q5:
                 ' An exact match counts a reference in ql. With ql11 0 the source line is stored
                 ' in ql2 while fewer than qla+1 are held, and ql3 keeps counting past that cap.
                 For j1 = 0 To pl1 - 1
-                    If pl2 = (pl99(j1)) Then
+                    If pl2 = pl99(j1) Then
                         ql(j1) = ql(j1) + 1
                         If ql11 = 0 Then
                             If ql3(j1) < qla + 1 Then ql2(ql3(j1), j1) = CLng(Microsoft.VisualBasic.Val(lineN1))
@@ -398,7 +388,7 @@ q5:
                         fo = 1
                         Exit For
                     ElseIf pl99(j2) > pl2 Then
-                        temp = pl41 & LTrim(RTrim(Str(pl99((j2)))))
+                        temp = pl41 & LTrim(RTrim(Str(pl99(j2))))
                         fo = 1
                         pl1a = 1
                         ql(j2) = ql(j2) + 1
